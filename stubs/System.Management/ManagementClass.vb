@@ -1,7 +1,6 @@
 ' Stand-in for the framework's System.Management (WMI), which Mono does not implement.
 ' It holds only what net3pcidGeneratorHelper uses: the instances of a class and their
 ' properties, read from what Linux shows of this machine; "" where nothing shows.
-Imports System.Collections.Generic
 Imports System.IO
 
 Namespace Global.System.Management
