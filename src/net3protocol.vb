@@ -34,12 +34,10 @@ Module net3protocol
         panel.Location = New Point(0, 0)
         panel.Visible = True
         panel.BringToFront()
-        form.Refresh()
     End Sub
 
     Public Sub net3panelHide(ByVal panel As Panel, ByVal form As Form)
         panel.Visible = False
-        form.Refresh()
     End Sub
 
     ' The language file holds one "section.id=text" line a text.
