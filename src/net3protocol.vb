@@ -94,8 +94,7 @@ Module net3protocol
         net3saveSet("Main", "RecentCheckForUpdates-Time", net3getUnixTime(DateTime.UtcNow))
         net3saveSet("Main", "RecentCheckForUpdates-Result", doc)
         Dim bac() As String = doc.Split("|")
-        If bac(1) <> net3getApplicationVersion(True) Then Return New String() {"Yes", bac(1), bac(2)}
-        Return New String() {"No", bac(1), bac(2)}
+        Return New String() {If(bac(1) <> net3getApplicationVersion(True), "Yes", "No"), bac(1), bac(2)}
     End Function
 
     ' Id and title of up to three info links from the last saved answer of the web script.
