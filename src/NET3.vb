@@ -327,6 +327,11 @@ Public Class NET3
 
 
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        If e.Error IsNot Nothing OrElse e.Cancelled Then
+            ' The setup file is missing or partial: never run it
+            MsgBox(net3protocol.net3getTranslation("NET3", "18"), MsgBoxStyle.Exclamation, net3protocolSettings.softwareTitle)
+            End
+        End If
         Me.ProgressBar2.Maximum = 100
         Me.ProgressBar2.Value = 100
         Me.Label8.Text = net3protocol.net3getTranslation("NET3", "15")

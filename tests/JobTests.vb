@@ -25,6 +25,16 @@ Public Class JobTests
         script.Click(505, 370) ' Install
         Assert.True(program.WaitForExit(30000))
         Assert.Contains(Path.Combine(home, "Update_fise.exe"), File.ReadAllText(Path.Combine(home, "Update_fise.exe.ran")))
+
+        ' A failed download is told of, and the file from before is not run.
+        File.Delete(Path.Combine(home, "Update_fise.exe.ran"))
+        script.Answer("2.2.0.0", 0, setupFile:="missing.exe")
+        script.Run(home, "netProtocol1")
+        Assert.True(WebScript.WaitFor(Function() script.Requests().Length = 1))
+        Thread.Sleep(2000)
+        script.Click(505, 370)
+        Assert.True(WebScript.WaitFor(Function() script.Shown("^OK$")))
+        Assert.False(File.Exists(Path.Combine(home, "Update_fise.exe.ran")))
     End Sub
 
     <Fact>

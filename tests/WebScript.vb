@@ -42,10 +42,11 @@ Public Class WebScript
         WebRequest.DefaultWebProxy = New WebProxy(Proxy)
     End Sub
 
-    ' The script's data: its newest version, so many info links, and its fingerprint secret.
-    Public Sub Answer(ByVal version As String, ByVal links As Integer, Optional ByVal secret As String = "YOUR_FINGERPRINT_SECRET")
+    ' The script's data: its newest version, so many info links, its fingerprint secret and the setup file it sends.
+    Public Sub Answer(ByVal version As String, ByVal links As Integer, Optional ByVal secret As String = "YOUR_FINGERPRINT_SECRET",
+                      Optional ByVal setupFile As String = "setup.exe")
         Dim data As New List(Of String) From {"version=" & version, "setup=http://webscript.test/files/Setup_fise.exe",
-            "setupfile=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "setup.exe"), "site=http://site.test/",
+            "setupfile=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, setupFile), "site=http://site.test/",
             "support=http://site.test/support", "infolink=http://site.test/info?id=", "secret=" & secret}
         For i As Integer = 1 To links
             data.Add("link=" & i & "|Link " & i)
@@ -106,6 +107,16 @@ Public Class WebScript
         info.UseShellExecute = False
         Process.Start(info).WaitForExit()
     End Sub
+
+    ' Whether a window of that name (a regular expression) shows.
+    Public Function Shown(ByVal name As String) As Boolean
+        Dim info As New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & name & """")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Dim search As Process = Process.Start(info)
+        search.WaitForExit()
+        Return search.ExitCode = 0
+    End Function
 
     Public Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
         For i As Integer = 1 To 300

@@ -22,6 +22,7 @@ Module Program
                 Answer(context, dataFile)
             Catch ex As Exception
                 Console.WriteLine(context.Request.RawUrl & ": " & ex.Message)
+                context.Response.StatusCode = 500
             End Try
             context.Response.Close()
         Loop
