@@ -103,19 +103,22 @@ Public Class WebScript
 
     ' Clicks a point of the program's window, as a user would.
     Public Sub Click(ByVal x As Integer, ByVal y As Integer)
-        Dim info As New ProcessStartInfo("xdotool", "search --sync --name ""^File Sender$"" mousemove --window %1 " & x & " " & y & " click 1")
-        info.UseShellExecute = False
-        Process.Start(info).WaitForExit()
+        Xdotool("search --sync --name ""^File Sender$"" mousemove --window %1 " & x & " " & y & " click 1")
     End Sub
 
     ' Whether a window of that name (a regular expression) shows.
     Public Function Shown(ByVal name As String) As Boolean
-        Dim info As New ProcessStartInfo("xdotool", "search --onlyvisible --name """ & name & """")
+        Return Xdotool("search --onlyvisible --name """ & name & """") = 0
+    End Function
+
+    ' Runs xdotool on the test display and returns its exit code; what it prints is dropped.
+    Private Function Xdotool(ByVal arguments As String) As Integer
+        Dim info As New ProcessStartInfo("xdotool", arguments)
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
-        Dim search As Process = Process.Start(info)
-        search.WaitForExit()
-        Return search.ExitCode = 0
+        Dim tool As Process = Process.Start(info)
+        tool.WaitForExit()
+        Return tool.ExitCode
     End Function
 
     Public Shared Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
