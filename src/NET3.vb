@@ -192,13 +192,13 @@ Public Class NET3
         Else
 
 
-            Dim bac() As String = doc.Split("|")
-            If net3protocol.net3getApplicationVersion(True) <> bac(1) Then
+            Dim answer() As String = doc.Split("|")
+            If net3protocol.net3getApplicationVersion(True) <> answer(1) Then
                 ' There is a new version to update
                 If Len(net3protocol.net3getSet("Main", "RecentCheckForUpdates-Time")) = 0 Then
                     newVersionInfo = net3protocol.net3getTranslation("NET3", "2")
                     newVersionInfo = newVersionInfo.Replace("KLTT", net3protocol.net3getApplicationVersion(True))
-                    newVersionInfo = newVersionInfo.Replace("ZZNT", bac(1))
+                    newVersionInfo = newVersionInfo.Replace("ZZNT", answer(1))
                     ' call MsgBox method and pass messages and buttons.
                     MsgBox(newVersionInfo, MsgBoxStyle.Exclamation, net3protocolSettings.softwareTitle)
 

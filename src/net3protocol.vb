@@ -93,16 +93,16 @@ Module net3protocol
 
         net3saveSet("Main", "RecentCheckForUpdates-Time", net3getUnixTime(DateTime.UtcNow))
         net3saveSet("Main", "RecentCheckForUpdates-Result", doc)
-        Dim bac() As String = doc.Split("|")
-        Return New String() {If(bac(1) <> net3getApplicationVersion(True), "Yes", "No"), bac(1), bac(2)}
+        Dim answer() As String = doc.Split("|")
+        Return New String() {If(answer(1) <> net3getApplicationVersion(True), "Yes", "No"), answer(1), answer(2)}
     End Function
 
     ' Id and title of up to three info links from the last saved answer of the web script.
     Public Function net3get3InfoLink() As String()
-        Dim bac() As String = net3getSet("Main", "RecentCheckForUpdates-Result").Split("|")
+        Dim answer() As String = net3getSet("Main", "RecentCheckForUpdates-Result").Split("|")
         Dim links(5) As String
         For i As Integer = 0 To 5
-            links(i) = If(i + 3 < bac.Length, bac(i + 3), "")
+            links(i) = If(i + 3 < answer.Length, answer(i + 3), "")
         Next
         Return links
     End Function
