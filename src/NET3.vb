@@ -315,12 +315,12 @@ Public Class NET3
     End Sub
 
     Private Sub client_ProgressChanged(ByVal sender As Object, ByVal e As DownloadProgressChangedEventArgs)
-        Dim bytesIn As Double = Double.Parse(e.BytesReceived.ToString())
-        Dim totalBytes As Double = Double.Parse(e.TotalBytesToReceive.ToString())
+        Dim bytesIn As Double = e.BytesReceived
+        Dim totalBytes As Double = e.TotalBytesToReceive
         If totalBytes > 0 Then
             Dim percentage As Double = bytesIn / totalBytes * 100
 
-            ProgressBar2.Value = Integer.Parse(Math.Truncate(percentage).ToString())
+            ProgressBar2.Value = CInt(Math.Truncate(percentage))
         End If
         Me.Label8.Text = e.BytesReceived & " / " & e.TotalBytesToReceive
     End Sub

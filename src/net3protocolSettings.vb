@@ -21,7 +21,7 @@ Module net3protocolSettings
             "&fv=" & net3protocol.net3getApplicationVersion(True) & _
             "&pcid=" & pcid & _
             "&ul=" & net3protocol.net3getLanguage() & _
-            "&r=" & Int(CInt(Math.Ceiling(Rnd() * 999999)) + 1) & _
+            "&r=" & (CInt(Math.Ceiling(Rnd() * 999999)) + 1) & _
             "&loc=" & location & _
             additionalParametersPairs
         ' The hash covers the query built so far plus pcid and fpSW; the script address is not
