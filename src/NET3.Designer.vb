@@ -192,7 +192,7 @@ Partial Class NET3
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(557, 103)
         Me.Label7.TabIndex = 4
-        Me.Label7.Text = "Dabel7"
+        Me.Label7.Text = "Label7"
         '
         'Label3
         '
